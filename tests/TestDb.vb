@@ -1,0 +1,33 @@
+Imports System.Configuration
+Imports Npgsql
+
+''' <summary>Puts rows in the site's database for a test; every test names its own rows with New Id.</summary>
+Module TestDb
+    Public Function NewId(ByVal prefix As String) As String
+        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 12)
+    End Function
+
+    Public Sub Sql(ByVal text As String, ByVal ParamArray values() As Object)
+        Using conn As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("EMR").ConnectionString)
+            conn.Open()
+            Using cmd As New NpgsqlCommand(text, conn)
+                For i As Integer = 0 To values.Length - 1
+                    cmd.Parameters.AddWithValue("p" & i, If(values(i), DBNull.Value))
+                Next
+                cmd.ExecuteNonQuery()
+            End Using
+        End Using
+    End Sub
+
+    ''' <summary>A patient with one admission; returns the patient number, the admission number is "I" and the rest of it.</summary>
+    Public Function NewPatient(Optional ByVal dob As Object = Nothing) As String
+        Dim ptNo As String = NewId("P")
+        Sql("INSERT INTO patient (pt_no, ptc_ptname, ptc_sex, ptd_dob) VALUES (@p0, 'TEST PATIENT', 'F', @p1)", ptNo, dob)
+        Sql("INSERT INTO ip_admission (ipno, pt_no, bedno) VALUES (@p0, @p1, 'B1')", IpOf(ptNo), ptNo)
+        Return ptNo
+    End Function
+
+    Public Function IpOf(ByVal ptNo As String) As String
+        Return "I" & ptNo.Substring(1)
+    End Function
+End Module
