@@ -1,6 +1,8 @@
 Imports System.Configuration
 Imports Npgsql
 
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>Puts rows in the site's database for a test; every test names its own rows with New Id.</summary>
 Module TestDb
     Public Function NewId(ByVal prefix As String) As String
