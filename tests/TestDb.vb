@@ -1,6 +1,3 @@
-Imports System.Configuration
-Imports Npgsql
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>Puts rows in the site's database for a test; every test names its own rows with New Id.</summary>
@@ -10,16 +7,12 @@ Module TestDb
     End Function
 
     Public Sub Sql(ByVal text As String, ByVal ParamArray values() As Object)
-        Using conn As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("EMR").ConnectionString)
-            conn.Open()
-            Using cmd As New NpgsqlCommand(text, conn)
-                For i As Integer = 0 To values.Length - 1
-                    cmd.Parameters.AddWithValue("p" & i, If(values(i), DBNull.Value))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
-        End Using
+        Db.Execute(text, values)
     End Sub
+
+    Public Function Query(ByVal text As String, ByVal ParamArray values() As Object) As DataTable
+        Return Db.Query(text, values)
+    End Function
 
     ''' <summary>A patient with one admission; returns the patient number, the admission number is "I" and the rest of it.</summary>
     Public Function NewPatient(Optional ByVal dob As Object = Nothing) As String
