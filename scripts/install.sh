@@ -3,4 +3,4 @@
 set -euo pipefail
 export DEBIAN_FRONTEND=noninteractive
 apt-get update -qq
-apt-get install -y -qq mono-devel postgresql llvm-14 mono-fastcgi-server4 nginx-light chromium >/dev/null
+apt-get install -y -qq mono-devel postgresql llvm-14 mono-fastcgi-server4 nginx-light >/dev/null
