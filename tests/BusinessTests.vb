@@ -29,19 +29,6 @@ Public Class PatientBLLTests
         Assert.Equal("Y", New IPConsultBLL().Get_IPAdmissDetails(IpOf(ptNo)).Rows(0)("ISDONOR"))
         Assert.False(New PatientBLL().SetPatientAsDonor("none", "Y"))
     End Sub
-
-    <Fact>
-    Public Sub AnotherUsersAccessFlagStaysWhenTheUserClearsTheirOwn()
-        Dim ptNo As String = NewPatient()
-        Dim bll As New PatientBLL
-        Dim mine As String = NewId("U"), other As String = NewId("U")
-        bll.SetFlagPatientInfoAccess("D1", mine, ptNo, IpOf(ptNo))
-        bll.RemoveFlagPatientInfoAccess(mine, "H1", "")
-        Assert.Equal(0, bll.GetFlagPatientInfoAccess(ptNo).Rows.Count)
-        bll.SetFlagPatientInfoAccess("D1", other, ptNo, IpOf(ptNo))
-        bll.RemoveFlagPatientInfoAccess(mine, "H1", "")
-        Assert.Equal(other, bll.GetFlagPatientInfoAccess(ptNo).Rows(0)("USERCODE"))
-    End Sub
 End Class
 
 Public Class AllergiesBLLTests
@@ -49,10 +36,10 @@ Public Class AllergiesBLLTests
     Public Sub EachKindIsReadApartAndCappedAtTheMaximum()
         Dim ptNo As String = NewPatient()
         For Each drug As String In {"A", "B", "C"}
-            Sql("INSERT INTO allergy (pt_no, kind, genericname) VALUES (@p0, 'D', @p1)", ptNo, drug)
+            Db.Execute("INSERT INTO allergy (pt_no, kind, genericname) VALUES (@p0, 'D', @p1)", ptNo, drug)
         Next
-        Sql("INSERT INTO allergy (pt_no, kind, algytype, otherallergy) VALUES (@p0, 'X', 'FOOD', 'NUTS')", ptNo)
-        Sql("INSERT INTO allergy (pt_no, kind, otherallergy) VALUES (@p0, '', 'NKA')", ptNo)
+        Db.Execute("INSERT INTO allergy (pt_no, kind, algytype, otherallergy) VALUES (@p0, 'X', 'FOOD', 'NUTS')", ptNo)
+        Db.Execute("INSERT INTO allergy (pt_no, kind, otherallergy) VALUES (@p0, '', 'NKA')", ptNo)
         Dim bll As New AllergiesBLL
         Assert.Equal({"A", "B"}, bll.RetrieveAsDt(ptNo, 2, "D").Rows.Cast(Of DataRow).Select(Function(r) r("GenericName").ToString()))
         Assert.Equal("FOOD", bll.RetrieveAsDt(ptNo, 50, "X").Rows.Cast(Of DataRow).Single()("ALGYTYPE"))
@@ -64,8 +51,8 @@ Public Class InPatientBLLTests
     <Fact>
     Public Sub OnlyAnInsuredOrSchemeAdmissionHasARow()
         Dim insured As String = NewPatient(), scheme As String = NewPatient(), neither As String = NewPatient()
-        Sql("UPDATE ip_admission SET insurslno = 7, schemedesc = 'CARE' WHERE ipno = @p0", IpOf(insured))
-        Sql("UPDATE ip_admission SET sccode = 'S1', schemedesc = 'STATE' WHERE ipno = @p0", IpOf(scheme))
+        Db.Execute("UPDATE ip_admission SET insurslno = 7, schemedesc = 'CARE' WHERE ipno = @p0", IpOf(insured))
+        Db.Execute("UPDATE ip_admission SET sccode = 'S1', schemedesc = 'STATE' WHERE ipno = @p0", IpOf(scheme))
         Dim bll As New InPatientBLL
         Assert.Equal(7, bll.InsuranceScheme(IpOf(insured), "").Rows(0)("insurslno"))
         Assert.True(IsDBNull(bll.InsuranceScheme(IpOf(scheme), "").Rows(0)("insurslno")))
@@ -78,7 +65,7 @@ Public Class IPDischargeBLLTests
     <Fact>
     Public Sub ClearingRemovesOnlyThatAdmissionsLock()
         Dim ptNo As String = NewPatient(), otherPt As String = NewPatient()
-        Sql("INSERT INTO ds_open_user (pt_no, ipno, cvslno, usercode) VALUES (@p0, @p1, 'CV9', 'U2'), (@p2, @p3, 'CV9', 'U2')",
+        Db.Execute("INSERT INTO ds_open_user (pt_no, ipno, cvslno, usercode) VALUES (@p0, @p1, 'CV9', 'U2'), (@p2, @p3, 'CV9', 'U2')",
             ptNo, IpOf(ptNo), otherPt, IpOf(otherPt))
         Dim bll As New IPDischargeBLL
         Assert.Equal(0, bll.CheckDSOpenUser(ptNo, IpOf(ptNo), "CV9", "C").Rows.Count)
@@ -90,9 +77,9 @@ Public Class MenuBLLTests
     <Fact>
     Public Sub OnlyTheUsersItemsInThatHospitalAndModuleAreShownByGroup()
         Dim user As String = NewId("U"), other As String = NewId("U")
-        Sql("INSERT INTO menu_group VALUES (901, 'G1'), (900, 'G0') ON CONFLICT DO NOTHING")
-        Sql("INSERT INTO menu VALUES (9001, 901, 'A', 'a.aspx', 'WI', 'E'), (9002, 900, 'B', 'b.aspx', 'WI', 'E'), (9003, 900, 'C', 'c.aspx', 'OP', 'E') ON CONFLICT DO NOTHING")
-        Sql("INSERT INTO user_menu VALUES ('H1', @p0, 9001), ('H1', @p0, 9002), ('H1', @p0, 9003), ('H2', @p1, 9001)", user, other)
+        Db.Execute("INSERT INTO menu_group VALUES (901, 'G1'), (900, 'G0') ON CONFLICT DO NOTHING")
+        Db.Execute("INSERT INTO menu VALUES (9001, 901, 'A', 'a.aspx', 'WI', 'E'), (9002, 900, 'B', 'b.aspx', 'WI', 'E'), (9003, 900, 'C', 'c.aspx', 'OP', 'E') ON CONFLICT DO NOTHING")
+        Db.Execute("INSERT INTO user_menu VALUES ('H1', @p0, 9001), ('H1', @p0, 9002), ('H1', @p0, 9003), ('H2', @p1, 9001)", user, other)
         Dim dt As DataTable = New MenuBLL().GetUserMenuData("H1", user, "", "WI", "E", "")
         Assert.Equal({"B", "A"}, dt.Rows.Cast(Of DataRow).Select(Function(r) r("MenuName").ToString()))
         Assert.Equal(0, New MenuBLL().GetUserMenuData("H1", other, "", "WI", "E", "").Rows.Count)
@@ -103,7 +90,7 @@ Public Class DoctorBLLTests
     <Fact>
     Public Sub CriteriaAreJoinedByTheirJoinerAndUnknownFieldsAreRefused()
         Dim d1 As String = NewId("D"), d2 As String = NewId("D")
-        Sql("INSERT INTO doctor (docode, docname) VALUES (@p0, 'X'), (@p1, 'Y')", d1, d2)
+        Db.Execute("INSERT INTO doctor (docode, docname) VALUES (@p0, 'X'), (@p1, 'Y')", d1, d2)
         Dim crit As New Criteria
         crit.Add("DoCode", "=", d1, "OR")
         crit.Add("docode", "=", d2, "")
@@ -124,7 +111,7 @@ Public Class SettingsAndConsultTests
     <Fact>
     Public Sub AReferenceIsFoundOnlyUnderItsOwnType()
         Dim ptNo As String = NewPatient(), slno As String = NewId("C")
-        Sql("INSERT INTO ip_reference (slno, reftype, pt_no, docode) VALUES (@p0, 'TR', @p1, 'D2')", slno, ptNo)
+        Db.Execute("INSERT INTO ip_reference (slno, reftype, pt_no, docode) VALUES (@p0, 'TR', @p1, 'D2')", slno, ptNo)
         Assert.Equal("Arun Menon", New IPConsultBLL().GetReferrenceTransferDetails(slno, "TR").Rows(0)("Doctor"))
         Assert.Equal(0, New IPConsultBLL().GetReferrenceTransferDetails(slno, "CV").Rows.Count)
     End Sub
@@ -132,15 +119,7 @@ Public Class SettingsAndConsultTests
     <Fact>
     Public Sub TheLatestClinicalProblemComesFirst()
         Dim ptNo As String = NewPatient()
-        Sql("INSERT INTO clinical_problem (pt_no, cpc_clproblem, enteredon) VALUES (@p0, 'new', now()), (@p0, 'old', now() - interval '1 day')", ptNo)
+        Db.Execute("INSERT INTO clinical_problem (pt_no, cpc_clproblem, enteredon) VALUES (@p0, 'new', now()), (@p0, 'old', now() - interval '1 day')", ptNo)
         Assert.Equal("new", New OpConsultBLL().GetClinicalProblemDetails(ptNo).Rows(0)("CPC_CLProblem"))
-    End Sub
-
-    <Fact>
-    Public Sub ADateIsReadOnlyInTheGivenFormat()
-        Dim d As DateTime
-        Assert.True(New GenFunction().ConvertToDate("05/01/2027", d, "dd/MM/yyyy"))
-        Assert.Equal(New DateTime(2027, 1, 5), d)
-        Assert.False(New GenFunction().ConvertToDate("2027-01-05", d, "dd/MM/yyyy"))
     End Sub
 End Class

@@ -5,11 +5,11 @@ Public Class OpenPageTests
     <Fact>
     Public Sub TheSignedInUserSeesThePatientsPage()
         Dim ptNo As String = NewPatient(Date.Today.AddYears(-40)), cvSlno As String = NewId("C")
-        Sql("UPDATE patient SET ptc_ptname = 'ANNA JOSE', ptc_pttype = 'VI' WHERE pt_no = @p0", ptNo)
-        Sql("INSERT INTO allergy (pt_no, kind, genericname, medicineitem) VALUES (@p0, 'D', 'ASPIRIN', NULL)", ptNo)
-        Sql("INSERT INTO allergy (pt_no, kind, otherallergy) VALUES (@p0, '', 'nka')", ptNo)
-        Sql("INSERT INTO ip_reference (slno, reftype, pt_no, docode) VALUES (@p0, 'CV', @p1, 'D2')", cvSlno, ptNo)
-        Sql("INSERT INTO clinical_problem (pt_no, cpc_clproblem) VALUES (@p0, 'Pneumonia')", ptNo)
+        Db.Execute("UPDATE patient SET ptc_ptname = 'ANNA JOSE', ptc_pttype = 'VI' WHERE pt_no = @p0", ptNo)
+        Db.Execute("INSERT INTO allergy (pt_no, kind, genericname, medicineitem) VALUES (@p0, 'D', 'ASPIRIN', NULL)", ptNo)
+        Db.Execute("INSERT INTO allergy (pt_no, kind, otherallergy) VALUES (@p0, '', 'nka')", ptNo)
+        Db.Execute("INSERT INTO ip_reference (slno, reftype, pt_no, docode) VALUES (@p0, 'CV', @p1, 'D2')", cvSlno, ptNo)
+        Db.Execute("INSERT INTO clinical_problem (pt_no, cpc_clproblem) VALUES (@p0, 'Pneumonia')", ptNo)
         Dim page As String = New Site().GetText(Site.PageUrl(ptNo, cvSlno))
 
         Assert.Contains(">Anna Jose</div>", page)
@@ -32,7 +32,7 @@ Public Class OpenPageTests
     <Fact>
     Public Sub ATransferShowsInPlaceOfAReferenceAndAUserWithoutRightsIsToldSo()
         Dim ptNo As String = NewPatient(), trSlno As String = NewId("T")
-        Sql("INSERT INTO ip_reference (slno, reftype, pt_no, docode) VALUES (@p0, 'TR', @p1, 'D2')", trSlno, ptNo)
+        Db.Execute("INSERT INTO ip_reference (slno, reftype, pt_no, docode) VALUES (@p0, 'TR', @p1, 'D2')", trSlno, ptNo)
         Dim page As String = New Site(NewId("U")).GetText(Site.PageUrl(ptNo, "", trSlno))
         Assert.Contains("Transferred To Dr.  Arun Menon", page)
         Assert.DoesNotContain("Reference as IP", page)

@@ -1,7 +1,7 @@
 ''' <summary>The page's postbacks and its unload call, from the page as it was rendered.</summary>
 Public Class PostBackTests
     Private Shared Function Scalar(ByVal sql As String, ByVal ptNo As String) As Object
-        Dim dt As DataTable = Query(sql, ptNo)
+        Dim dt As DataTable = Db.Query(sql, ptNo)
         Return If(dt.Rows.Count = 0 OrElse IsDBNull(dt.Rows(0)(0)), Nothing, dt.Rows(0)(0))
     End Function
 
@@ -46,9 +46,9 @@ Public Class PostBackTests
     Public Sub TheRefreshButtonsShowWhatChangedSinceThePageWasOpened()
         Dim ptNo As String = NewPatient(), site As New Site, url As String = Site.PageUrl(ptNo)
         Dim page As String = site.GetText(url)
-        Sql("INSERT INTO allergy (pt_no, kind, genericname) VALUES (@p0, 'D', 'IBUPROFEN')", ptNo)
-        Sql("UPDATE patient SET ptalertremarks = 'diabetic' WHERE pt_no = @p0", ptNo)
-        Sql("INSERT INTO clinical_problem (pt_no, cpc_clproblem) VALUES (@p0, 'Anaemia')", ptNo)
+        Db.Execute("INSERT INTO allergy (pt_no, kind, genericname) VALUES (@p0, 'D', 'IBUPROFEN')", ptNo)
+        Db.Execute("UPDATE patient SET ptalertremarks = 'diabetic' WHERE pt_no = @p0", ptNo)
+        Db.Execute("INSERT INTO clinical_problem (pt_no, cpc_clproblem) VALUES (@p0, 'Anaemia')", ptNo)
         Assert.Contains("Ibuprofen", site.PostBack(url, page, "btnRefreshAllergy"))
         Assert.Contains(">Diabetic</textarea>", site.PostBack(url, page, "btnRefreshPatientInfo"))
         Assert.Contains(">Anaemia</div>", site.PostBack(url, page, "btnRefreshClinicalProblem"))
@@ -58,12 +58,12 @@ Public Class PostBackTests
     Public Sub LeavingThePageOrTheDSUserButtonReleasesTheDischargeSummaryLock()
         Dim ptNo As String = NewPatient(), site As New Site, url As String = Site.PageUrl(ptNo, "CV1")
         Dim lockSql As String = "INSERT INTO ds_open_user (pt_no, ipno, cvslno, usercode) VALUES (@p0, 'I' || substr(@p0, 2), 'CV1', 'U2')"
-        Sql(lockSql, ptNo)
+        Db.Execute(lockSql, ptNo)
         Dim answer As String = Site.Read(site.Send(Site.Root & "/EMR/IPConsult.aspx/UnloadDisUser",
             "{""paramData"":{""PtNo"":""" & ptNo & """,""IPNO"":""" & IpOf(ptNo) & """,""CvSlno"":""CV1""}}", "application/json"))
         Assert.Equal("{""d"":""True""}", answer)
         Assert.Null(Scalar("SELECT usercode FROM ds_open_user WHERE pt_no = @p0", ptNo))
-        Sql(lockSql, ptNo)
+        Db.Execute(lockSql, ptNo)
         site.PostBack(url, site.GetText(url), "btnDSUser")
         Assert.Null(Scalar("SELECT usercode FROM ds_open_user WHERE pt_no = @p0", ptNo))
     End Sub

@@ -6,19 +6,11 @@ Module TestDb
         Return prefix & Guid.NewGuid().ToString("N").Substring(0, 12)
     End Function
 
-    Public Sub Sql(ByVal text As String, ByVal ParamArray values() As Object)
-        Db.Execute(text, values)
-    End Sub
-
-    Public Function Query(ByVal text As String, ByVal ParamArray values() As Object) As DataTable
-        Return Db.Query(text, values)
-    End Function
-
     ''' <summary>A patient with one admission; returns the patient number, the admission number is "I" and the rest of it.</summary>
     Public Function NewPatient(Optional ByVal dob As Object = Nothing) As String
         Dim ptNo As String = NewId("P")
-        Sql("INSERT INTO patient (pt_no, ptc_ptname, ptc_sex, ptd_dob) VALUES (@p0, 'TEST PATIENT', 'F', @p1)", ptNo, dob)
-        Sql("INSERT INTO ip_admission (ipno, pt_no, bedno) VALUES (@p0, @p1, 'B1')", IpOf(ptNo), ptNo)
+        Db.Execute("INSERT INTO patient (pt_no, ptc_ptname, ptc_sex, ptd_dob) VALUES (@p0, 'TEST PATIENT', 'F', @p1)", ptNo, dob)
+        Db.Execute("INSERT INTO ip_admission (ipno, pt_no, bedno) VALUES (@p0, @p1, 'B1')", IpOf(ptNo), ptNo)
         Return ptNo
     End Function
 

@@ -1,3 +1,5 @@
+Imports Cylaza.Mediware.CAS.Domain
+
 Namespace Cylaza.Mediware.CAS.Core
     Public Class PatientBLL
         ''' <summary>The patient's banner row; the ages are counted from the date of birth today.</summary>
@@ -20,7 +22,7 @@ Namespace Cylaza.Mediware.CAS.Core
             Return Db.Query("SELECT ipd_predisdate FROM ip_admission WHERE pt_no = @p0 AND ipno = @p1 AND ipd_predisdate IS NOT NULL", sPtNo, sIpNo)
         End Function
 
-        Public Function SaveApproximateDischargeDate(ByVal dto As Cylaza.Mediware.CAS.Domain.IPConsultDto) As Boolean
+        Public Function SaveApproximateDischargeDate(ByVal dto As IPConsultDto) As Boolean
             Return Db.Execute("UPDATE ip_admission SET ipd_predisdate = @p2 WHERE pt_no = @p0 AND ipno = @p1",
                 dto.PatientNo, dto.VisitSlNo, dto.ApproxDischargeDate.Date) > 0
         End Function
