@@ -159,7 +159,7 @@ Partial Class EMR_IPConsult
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').css('background-color', 'rgb(245, 11, 11)');});", False)
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').attr('title', 'Back Date Visit');});", False)
                 End If
-                If Not dt1 Is Nothing AndAlso Not IsDBNull(dt1.Rows(0)("ISDONOR")) Then
+                If Not dt1 Is Nothing AndAlso dt1.Rows.Count > 0 AndAlso Not IsDBNull(dt1.Rows(0)("ISDONOR")) Then
                     If dt1.Rows(0)("ISDONOR") = "Y" Then
                         lblDonor.Visible = True
                         btnDonor.Visible = True
@@ -317,7 +317,7 @@ Partial Class EMR_IPConsult
             If dtClinicalProblem.Rows.Count > 0 Then
                 divClinicalProblem.Visible = True
                 divCPhead.Visible = True
-                divClinicalProblem.InnerHtml = dtClinicalProblem.Rows(0)("CPC_CLProblem")
+                divClinicalProblem.InnerText = dtClinicalProblem.Rows(0)("CPC_CLProblem")
                 divClinicalProblem.Attributes.Add("ToolTip", dtClinicalProblem.Rows(0)("CPC_CLProblem").ToString.Replace(vbCrLf, "<br />").Replace(vbCr, "<br />").Replace(vbLf, "<br />"))
 
             Else
@@ -386,7 +386,7 @@ Partial Class EMR_IPConsult
                     sbAllergy.Append("<tr>")
                     sbAllergy.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray'>" & sCounter & ".")
                     sbAllergy.Append("</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);white-space: normal;word-break: break-word;'>")
-                    sbAllergy.Append(StrConv(dr1("ALGYTYPE") & " (" & dr1("OTHERALLERGY") & ") ", VbStrConv.ProperCase))
+                    sbAllergy.Append(HttpUtility.HtmlEncode(StrConv(dr1("ALGYTYPE") & " (" & dr1("OTHERALLERGY") & ") ", VbStrConv.ProperCase)))
                     sbAllergy.Append("</td></tr>")
                 Next
                 'Others text
@@ -398,7 +398,7 @@ Partial Class EMR_IPConsult
                     If dtOthers.Rows(0)("OTHERALLERGY").ToString.ToUpper = "NKA" Then
                         sbAllergy.Append("No Known Allergies")
                     Else
-                        sbAllergy.Append(dtOthers.Rows(0)("OTHERALLERGY"))
+                        sbAllergy.Append(HttpUtility.HtmlEncode(dtOthers.Rows(0)("OTHERALLERGY")))
 
                     End If
 
