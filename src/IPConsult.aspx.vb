@@ -103,24 +103,24 @@ Partial Class EMR_IPConsult
         Dim objcrit As New Criteria
         Dim objDoctor As DoctorBLL
         Dim odoc As DoctorDto
-        Dim dt, dt1 As DataTable
-        Dim sasDoc As String
-        sasDoc = ""
+        Dim dt, dtAdmission As DataTable
+        Dim sDocName As String
+        sDocName = ""
         Dim objDoc As New DoctorDto
         Dim bReturn As Boolean
         objDoctor = New DoctorBLL
-        dt1 = New DataTable
+        dtAdmission = New DataTable
         Dim objIpConsult As New IPConsultBLL
 
-        Dim comm As New ReferenceBLL
+        Dim objReference As New ReferenceBLL
 
         Dim objSetting As New SettingsBLL()
-        Dim ObjHospitaLsetting As New HospitalSettingsDto()
+        Dim objHospitalSetting As New HospitalSettingsDto()
 
         Try
-            ObjHospitaLsetting = objSetting.GetHospitalSettings()
+            objHospitalSetting = objSetting.GetHospitalSettings()
 
-            Session("HospitalTime") = ObjHospitaLsetting.NursesBackDateEditInHours
+            Session("HospitalTime") = objHospitalSetting.NursesBackDateEditInHours
 
             Dim sPtNo As String = Request("pt_no")
             If sPtNo.Length > 0 Then
@@ -133,34 +133,34 @@ Partial Class EMR_IPConsult
                 objcrit.Clear()
                 objcrit.Add("DoCode", "=", Request("DoCode"), "")
                 objDoc = objDoctor.Retrieve(objcrit).ElementAtOrDefault(0)
-                sasDoc = "Dr. " + objDoc.DocName
+                sDocName = "Dr. " + objDoc.DocName
                 If objDoc.DocQualification <> "" Then
-                    sasDoc = sasDoc + ", " + objDoc.DocQualification
+                    sDocName = sDocName + ", " + objDoc.DocQualification
                 End If
 
-                LblDocName.InnerText = sasDoc
-                LblDoc.InnerText = sasDoc
+                LblDocName.InnerText = sDocName
+                LblDoc.InnerText = sDocName
 
 
-                LblDoc.Attributes.Add("title", sasDoc)
+                LblDoc.Attributes.Add("title", sDocName)
                 lblPatientDob.InnerText = sPat
                 hdnDocCode.Value = Request("DoCode").Trim
 
                 lblVisitDate.InnerText = Request("Admitdate")
 
-                dt1 = objIpConsult.Get_IPAdmissDetails(Request("IpNo").Trim)
-                If Not dt1 Is Nothing AndAlso dt1.Rows.Count > 0 Then
-                    lblBedNo.InnerText = "Bed No: " & dt1.Rows(0)("BEDNO")
-                    lblBedNo.Attributes.Add("title", dt1.Rows(0)("BEDNO"))
-                    lblBedNumber.InnerText = "Bed No: " & dt1.Rows(0)("BEDNO")
+                dtAdmission = objIpConsult.Get_IPAdmissDetails(Request("IpNo").Trim)
+                If Not dtAdmission Is Nothing AndAlso dtAdmission.Rows.Count > 0 Then
+                    lblBedNo.InnerText = "Bed No: " & dtAdmission.Rows(0)("BEDNO")
+                    lblBedNo.Attributes.Add("title", dtAdmission.Rows(0)("BEDNO"))
+                    lblBedNumber.InnerText = "Bed No: " & dtAdmission.Rows(0)("BEDNO")
                 End If
 
                 If Request("VisitDate") <> objGen.GetDateString(Date.Today, "dd/MM/yyyy") Then
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').css('background-color', 'rgb(245, 11, 11)');});", False)
                     RunScript(" $(document).ready(function () {$('#divVisitInfo').attr('title', 'Back Date Visit');});", False)
                 End If
-                If Not dt1 Is Nothing AndAlso dt1.Rows.Count > 0 AndAlso Not IsDBNull(dt1.Rows(0)("ISDONOR")) Then
-                    If dt1.Rows(0)("ISDONOR") = "Y" Then
+                If Not dtAdmission Is Nothing AndAlso dtAdmission.Rows.Count > 0 AndAlso Not IsDBNull(dtAdmission.Rows(0)("ISDONOR")) Then
+                    If dtAdmission.Rows(0)("ISDONOR") = "Y" Then
                         lblDonor.Visible = True
                         btnDonor.Visible = True
                         btnDonor.Value = "Unmark Donor"
@@ -250,7 +250,7 @@ Partial Class EMR_IPConsult
                     lblPatientOccupation.Visible = False
                 End If
                 If Not IsDBNull(dtPatient.Rows(0)("PatientPhoto")) Then
-                    imgPhoto.Src = ObjHospitaLsetting.WebImagePath + "\PatientPhoto\" & dtPatient.Rows(0)("PatientPhoto")
+                    imgPhoto.Src = objHospitalSetting.WebImagePath + "\PatientPhoto\" & dtPatient.Rows(0)("PatientPhoto")
                 End If
 
 
@@ -287,7 +287,7 @@ Partial Class EMR_IPConsult
                 End If
                 Dim InfectionStatus As String
 
-                InfectionStatus = comm.CheckInfectionStatus(sPtNo)
+                InfectionStatus = objReference.CheckInfectionStatus(sPtNo)
 
                 If InfectionStatus = "CN" Then
                     btnContagious.Visible = True
@@ -352,7 +352,7 @@ Partial Class EMR_IPConsult
         Dim bReturnValue As Boolean
         Dim prvReaction As String = ""
         sbAllergy = New StringBuilder
-        Dim sCounter As Integer = 0
+        Dim iCounter As Integer = 0
         Dim dtOthers As New DataTable
         Try
             Dim sPtNo As String = Request("pt_no")
@@ -370,9 +370,9 @@ Partial Class EMR_IPConsult
                     If prvReaction.Length > 0 Then
                         prvReaction &= "<br/>"
                     End If
-                    sCounter += 1
+                    iCounter += 1
                     sbAllergy.Append("<tr>")
-                    sbAllergy.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray;width:12%''>" & sCounter & ".")
+                    sbAllergy.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray;width:12%''>" & iCounter & ".")
                     sbAllergy.Append("</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);white-space: normal;word-break: break-word;'>")
                     sbAllergy.Append(StrConv(dr("GenericName") & IIf(IsDBNull(dr("MedicineItem")), "", " (" & dr("MedicineItem") & ") "), VbStrConv.ProperCase))
                     sbAllergy.Append("</td></tr>")
@@ -382,9 +382,9 @@ Partial Class EMR_IPConsult
                     If prvReaction.Length > 0 Then
                         prvReaction &= "<br/>"
                     End If
-                    sCounter += 1
+                    iCounter += 1
                     sbAllergy.Append("<tr>")
-                    sbAllergy.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray'>" & sCounter & ".")
+                    sbAllergy.Append("<td style='padding-right:8px;vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);color:gray'>" & iCounter & ".")
                     sbAllergy.Append("</td><td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);white-space: normal;word-break: break-word;'>")
                     sbAllergy.Append(HttpUtility.HtmlEncode(StrConv(dr1("ALGYTYPE") & " (" & dr1("OTHERALLERGY") & ") ", VbStrConv.ProperCase)))
                     sbAllergy.Append("</td></tr>")
@@ -393,7 +393,7 @@ Partial Class EMR_IPConsult
 
                 If dtOthers IsNot Nothing AndAlso dtOthers.Rows.Count > 0 Then
                     sbAllergy.Append("<tr>")
-                    sCounter += 1
+                    iCounter += 1
                     sbAllergy.Append("<td style='vertical-align:top;border-bottom:1px solid rgb(230, 230, 230);font-weight: bold;'>")
                     If dtOthers.Rows(0)("OTHERALLERGY").ToString.ToUpper = "NKA" Then
                         sbAllergy.Append("No Known Allergies")
@@ -408,7 +408,7 @@ Partial Class EMR_IPConsult
                 sbAllergy.Append("</table>")
                 sbAllergy.Append("</div>")
                 DivAlergy.InnerHtml = sbAllergy.ToString()
-                If sCounter > 0 Then
+                If iCounter > 0 Then
                     DivAlergy.Visible = True
                 Else
                     DivAlergy.Visible = False
@@ -532,13 +532,13 @@ Partial Class EMR_IPConsult
         Dim objPatient As New PatientBLL
         Dim objGen As New GenFunction
         Dim apprxdate As DateTime
-        Dim dblDisDate As DateTime
+        Dim dToday As DateTime
         Dim bSave As Boolean
         Dim objIPConsultDto As New IPConsultDto
-        objGen.ConvertToDate(Date.Today.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture), dblDisDate, "dd/MM/yyyy")
+        objGen.ConvertToDate(Date.Today.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture), dToday, "dd/MM/yyyy")
         If txtAprxDisDate.Value <> "" Then
             If objGen.ConvertToDate(txtAprxDisDate.Value, apprxdate, "dd/MM/yyyy") Then
-                If apprxdate < dblDisDate Then
+                If apprxdate < dToday Then
                     txtAprxDisDate.Focus()
                     txtAprxDisDate.Value = ""
                     btnSaveApprDisDate.Style("display") = "inline-block"
