@@ -91,8 +91,7 @@ Partial Class EMR_IPConsult
     End Function
     Protected Sub btnDSUser_ServerClick(sender As Object, e As EventArgs) Handles btnDSUser.ServerClick
         Dim objIpDischarge As New IPDischargeBLL
-        Dim dtDsUser As New DataTable
-        dtDsUser = objIpDischarge.CheckDSOpenUser(Request("Pt_No"), Request("IPNO"), Request("CvSlno"), "C")
+        objIpDischarge.CheckDSOpenUser(Request("Pt_No"), Request("IPNO"), Request("CvSlno"), "C")
     End Sub
     Private Function LoadPatientInfo() As Boolean
         Dim objPat As New PatientBLL
@@ -677,8 +676,7 @@ Partial Class EMR_IPConsult
     Public Shared Function UnloadDisUser(ByVal paramData As Dictionary(Of String, String)) As String
         Try
             Dim objIpDischarge As New IPDischargeBLL
-            Dim dtDsUser As New DataTable
-            dtDsUser = objIpDischarge.CheckDSOpenUser(paramData("PtNo"), paramData("IPNO"), paramData("CvSlno"), "C")
+            objIpDischarge.CheckDSOpenUser(paramData("PtNo"), paramData("IPNO"), paramData("CvSlno"), "C")
             Return "True"
         Catch ex As Exception
             Dim objGen As New GenFunction
